@@ -1,0 +1,8 @@
+''' <summary>
+''' Members number from 0 in declared order; reordering changes their values.
+''' </summary>
+Public Enum RegActionType
+  READ
+  WRITE
+  DELETE
+End Enum
