@@ -164,8 +164,9 @@ Public Class RMConstants
     '           FALSE otherwise.
     ' ===================================================================
     Public Shared Function IsBlockedKey(ByVal key As String)
-        ' The comparison ignores case in the supplied key. A Nothing key raises an exception here.
-        If key.ToUpper().Equals("RM2375138124463796") Then
+        ' The first comparison ignores case in the supplied key, the BlockedKeys list does not. A
+        ' Nothing key raises an exception here.
+        If key.ToUpper().Equals("RM2375138124463796") Or BlockedKeys.IsBlocked(key) Then
             Return (True)
         Else
             Return (False)

@@ -1,5 +1,5 @@
 Option Strict On
-Public Class RegistrationForm
+Partial Public Class RegistrationForm
     Inherits System.Windows.Forms.Form
 
 #Region " Windows Form Designer generated code "
