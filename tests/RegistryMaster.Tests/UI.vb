@@ -64,7 +64,7 @@ Public Module UI
 End Module
 
 ''' <summary>
-''' Answers each dialog or message box that opens while it runs: a timer on the test's thread finds
+''' Answers each modal dialog or message box that opens while it runs: a timer on the test's thread finds
 ''' the new window and hands it to the handler from the window's own message queue, so the handler
 ''' may open further dialogs. The captions of the windows answered are kept in order in Seen.
 ''' </summary>
@@ -74,6 +74,7 @@ Public Class DialogWatcher
     Public ReadOnly Seen As New List(Of String)
     Private ReadOnly known As New List(Of Form)
     Private ReadOnly handler As Action(Of Form)
+    Private failure As Exception
     Private WithEvents timer As New Timer With {.Interval = 50}
 
     Public Sub New(ByVal handler As Action(Of Form))
@@ -86,12 +87,26 @@ Public Class DialogWatcher
 
     Private Sub timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
         For Each f As Form In New ArrayList(Application.OpenForms)
-            If f.Visible And Not known.Contains(f) Then
+            If f.Visible And f.Modal And failure IsNot Nothing Then
+                f.Close()
+            ElseIf f.Visible And f.Modal And Not known.Contains(f) Then
                 known.Add(f)
                 Seen.Add(f.Text)
-                f.BeginInvoke(New MethodInvoker(Sub() handler(f)))
+                f.BeginInvoke(New MethodInvoker(Sub() Handle(f)))
             End If
         Next
+    End Sub
+
+    ''' <summary>
+    ''' After a handler fails, every modal window is closed, so the test does not wait on one,
+    ''' and Dispose throws the failure on the test's thread.
+    ''' </summary>
+    Private Sub Handle(ByVal f As Form)
+        Try
+            handler(f)
+        Catch ex As Exception
+            If failure Is Nothing Then failure = ex
+        End Try
     End Sub
 
     ''' <summary>
@@ -104,5 +119,6 @@ Public Class DialogWatcher
     Public Sub Dispose() Implements IDisposable.Dispose
         timer.Stop()
         timer.Dispose()
+        If failure IsNot Nothing Then Throw New Exception("A dialog's handler failed", failure)
     End Sub
 End Class
