@@ -51,11 +51,9 @@ Partial Public Class RegKeyForm
             Case RegValType.REG_DWORD
                 data &= rka.Data
             Case RegValType.REG_MULTI_SZ
+                ' One item a line, with no line break after the last, so OK gives the same items.
                 If Not rka.Data Is Nothing Then
-                    Dim item As String
-                    For Each item In CType(rka.Data, IEnumerable)
-                        data += item & vbCrLf
-                    Next
+                    data = String.Join(vbCrLf, CType(rka.Data, String()))
                 End If
             Case Else
                 data &= rka.Data
