@@ -1,5 +1,8 @@
+Imports Microsoft.Win32
+
 ''' <summary>
-''' Job 1 (start) and job 2 (register), and the key check under them. No key used here verifies.
+''' Jobs 1 (start), 2 (register) and 17 (about), and the key check under them. No key used here
+''' verifies.
 ''' </summary>
 Public Class StartTests
 
@@ -7,6 +10,74 @@ Public Class StartTests
     Public Sub StartAsksToRegisterAndShowsUnregistered()
         Dim main As RegMasterForm = OpenMain()
         Assert.Equal("Registry Master 2.0.1 (UNREGISTERED: http://www.dalterel.example)", main.Text)
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RegisterRefusesMissingInfoAndInvalidKeysAndSavesDemoUnregistered()
+        Dim main As RegMasterForm = OpenMain()
+        Dim stillOpen As Boolean
+        Using watcher As New DialogWatcher(Sub(f)
+                                               If TypeOf f Is RegistrationForm Then
+                                                   Dim reg As RegistrationForm = CType(f, RegistrationForm)
+                                                   reg.editRegisteredTo.Text = ""
+                                                   reg.btnOK.PerformClick()
+                                                   reg.editRegisteredTo.Text = " Test User "
+                                                   reg.editRegistrationKey.Text = "RM0000000000000000"
+                                                   reg.btnOK.PerformClick()
+                                                   stillOpen = reg.Visible
+                                                   reg.editRegistrationKey.Text = " demo "
+                                                   reg.btnOK.PerformClick()
+                                               Else
+                                                   DialogWatcher.Answer(f, DialogResult.OK)
+                                               End If
+                                           End Sub)
+            main.mnuHelpRegister.PerformClick()
+            Assert.Equal(New String() {"Registration Information", "Missing Info", "Invalid registraton key"}, watcher.Seen.ToArray())
+        End Using
+        Assert.True(stillOpen)
+        Dim saved As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Dalterel\RegistryMaster")
+        Assert.Equal("Test User", saved.GetValue("registeredto"))
+        Assert.Equal("demo", saved.GetValue("registration"))
+        Assert.False(RMConstants.IsRegistered)
+        Assert.EndsWith("(UNREGISTERED: http://www.dalterel.example)", main.Text)
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub KeyCheckRefusesWrongLengthPrefixDigitsAndSums()
+        Dim check As New CynoTor(RMConstants.GetAppStr(), RMConstants.GetKey1(), RMConstants.GetKey2())
+        Assert.False(check.VerifyKey("RM123456789012345"))
+        Assert.False(check.VerifyKey("RM12345678901234567"))
+        Assert.False(check.VerifyKey("RM1234ABCD12341234"))
+        ' The four groups add up to the key total, but the first two do not give key1.
+        Assert.False(check.VerifyKey("RM5000499800000000"))
+        ' Digits whose sums fit this checker, behind another prefix.
+        Assert.False(New CynoTor("ZZ", 1000, 8998).VerifyKey("RM0500050044994499"))
+        Assert.False(check.VerifyKey("DEMO"))
+    End Sub
+
+    <Fact>
+    Public Sub BlockedKeysListIsAskedByIsBlockedKey()
+        Dim keys() As String = CType(GetType(BlockedKeys).GetField("m_Keys", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), String())
+        For Each key As String In keys
+            Assert.True(RMConstants.IsBlockedKey(key))
+        Next
+        Assert.False(RMConstants.IsBlockedKey("DEMO"))
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsNameVersionAndUnregistered()
+        Dim main As RegMasterForm = OpenMain()
+        Dim labels() As String = Nothing
+        Using New DialogWatcher(Sub(f)
+                                    Dim about As AboutDlg = CType(f, AboutDlg)
+                                    labels = New String() {about.lblApp.Text, about.lblVersion.Text, about.lblRegistered.Text}
+                                    about.btnOK.PerformClick()
+                                End Sub)
+            main.mnuHelpAbout.PerformClick()
+        End Using
+        Assert.Equal(New String() {"Registry Master", "Version: 2.0.1", "UNREGISTERED"}, labels)
         main.Close()
     End Sub
 
