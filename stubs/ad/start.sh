@@ -5,7 +5,8 @@
 set -e
 here=$(cd "$(dirname "$0")" && pwd)
 run=/tmp/registrymaster-ad
-[ -f "$run/slapd.pid" ] && kill "$(cat "$run/slapd.pid")" 2>/dev/null && sleep 1
+# Any slapd already running (an earlier start, or the one the package may start) holds the port.
+pkill -x slapd && sleep 1 || true
 rm -rf "$run" && mkdir -p "$run/db"
 sed -e "s|@HERE@|$here|g" -e "s|@RUN@|$run|g" "$here/slapd.conf" > "$run/slapd.conf"
 grep -qw RootDSE /etc/hosts || echo "127.0.0.1 RootDSE" >> /etc/hosts
