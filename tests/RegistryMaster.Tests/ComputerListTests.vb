@@ -44,7 +44,7 @@ Public Class ComputerListTests
     Public Sub TextFileImportSkipsBlankLinesAndDropsQuotesAndSpaces()
         Dim file As String = NewTempFile(".txt", String.Join(vbCrLf, New String() {"alpha", "", "  ""beta""  ", "gamma delta", ""}))
         Dim main As RegMasterForm = OpenMain()
-        Using New DialogWatcher(Sub(f) AnswerFileDialog(f, file))
+        Using New DialogWatcher(Sub(f) AnswerWithFile(f, file))
             main.mnuImportCompTxt.PerformClick()
         End Using
         Assert.Equal(New String() {"alpha", "beta", "gammadelta"}, Names(main))
@@ -56,13 +56,7 @@ Public Class ComputerListTests
         Dim file As String = NewTempFile(".txt")
         Dim main As RegMasterForm = OpenMain()
         main.ComputerList.Items.AddRange(New Object() {"pc2", "pc1"})
-        Using watcher As New DialogWatcher(Sub(f)
-                                               If f.Text = "Save computer list as..." Then
-                                                   AnswerFileDialog(f, file)
-                                               Else
-                                                   DialogWatcher.Answer(f, DialogResult.OK)
-                                               End If
-                                           End Sub)
+        Using watcher As New DialogWatcher(Sub(f) AnswerWithFile(f, file))
             main.mnuFileExportCompList.PerformClick()
             Assert.Equal("File exported successfully.", watcher.Seen.Last())
         End Using

@@ -89,13 +89,7 @@ Public Class ExecuteTests
         Dim file As String = NewTempFile(".txt")
         Dim main As RegMasterForm = OpenMain()
         main.ResultsText.Text = "one" & vbLf & "two"
-        Using watcher As New DialogWatcher(Sub(f)
-                                               If f.Text = "Save Results As..." Then
-                                                   AnswerFileDialog(f, file)
-                                               Else
-                                                   DialogWatcher.Answer(f, DialogResult.Yes)
-                                               End If
-                                           End Sub)
+        Using watcher As New DialogWatcher(Sub(f) AnswerWithFile(f, file))
             main.mnuFileSaveResultsAs.PerformClick()
             main.mnuFileClearResults.PerformClick()
             Assert.Equal(New String() {"Save Results As...", "Results saved successfully.", "Clear Results"}, watcher.Seen.ToArray())

@@ -11,7 +11,7 @@ Public Class ImportRegTests
         IO.File.WriteAllText(file, regText, enc)
         Dim main As RegMasterForm = OpenMain()
         main.RegOpenFileDialog.FilterIndex = 2
-        Using New DialogWatcher(Sub(f) AnswerFileDialog(f, file))
+        Using New DialogWatcher(Sub(f) AnswerWithFile(f, file))
             main.btnImportKey.PerformClick()
         End Using
         Return main

@@ -17,7 +17,7 @@ Public Class LicenseTests
         Assert.Equal(license, dlg.editText.Text)
 
         Dim file As String = NewTempFile(".txt")
-        Using New DialogWatcher(Sub(f) AnswerFileDialog(f, file))
+        Using New DialogWatcher(Sub(f) AnswerWithFile(f, file))
             dlg.btnSave.PerformClick()
         End Using
         Assert.Equal(license, IO.File.ReadAllText(file))

@@ -119,13 +119,7 @@ Public Class RegActionTests
         main.RegActionList.Items.Add(New RegKeyAction(RegActionType.WRITE, RegHive.HKU, "Software\T", "", RegValType.REG_DWORD, 7))
         main.RegActionList.Items.Add(New RegKeyAction(RegActionType.READ, RegHive.HKCR, "T", "", RegValType.REG_SZ, Nothing, True))
         Dim exported As String() = Texts(main)
-        Using New DialogWatcher(Sub(f)
-                                    If f.Text.StartsWith("Save") Or f.Text.StartsWith("Select") Then
-                                        AnswerFileDialog(f, file)
-                                    Else
-                                        DialogWatcher.Answer(f, DialogResult.OK)
-                                    End If
-                                End Sub)
+        Using New DialogWatcher(Sub(f) AnswerWithFile(f, file))
             main.mnuFileExportRegActions.PerformClick()
             main.RegOpenFileDialog.FilterIndex = 1
             main.mnuImportRegAction.PerformClick()
@@ -138,13 +132,7 @@ Public Class RegActionTests
     Public Sub BrokenActionFileIsReported()
         Dim file As String = NewTempFile(".rga", "not a list of actions")
         Dim main As RegMasterForm = OpenMain()
-        Using watcher As New DialogWatcher(Sub(f)
-                                               If f.Text.StartsWith("Select") Then
-                                                   AnswerFileDialog(f, file)
-                                               Else
-                                                   DialogWatcher.Answer(f, DialogResult.OK)
-                                               End If
-                                           End Sub)
+        Using watcher As New DialogWatcher(Sub(f) AnswerWithFile(f, file))
             main.RegOpenFileDialog.FilterIndex = 1
             main.btnImportKey.PerformClick()
             Assert.Equal("Error importing registry actions", watcher.Seen.Last())

@@ -38,9 +38,14 @@ Public Module UI
     End Function
 
     ''' <summary>
-    ''' Types path into a Mono file dialog's name box and presses its Open or Save button.
+    ''' Types path into a Mono file dialog's name box and presses its Open or Save button; any
+    ''' other window, such as the message box that follows, is answered Yes.
     ''' </summary>
-    Public Sub AnswerFileDialog(ByVal dlg As Form, ByVal path As String)
+    Public Sub AnswerWithFile(ByVal dlg As Form, ByVal path As String)
+        If dlg.GetType().Name <> "DialogForm" Then
+            DialogWatcher.Answer(dlg, DialogResult.Yes)
+            Exit Sub
+        End If
         For Each c As Control In dlg.Controls
             If c.GetType() Is GetType(ComboBox) AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then c.Text = path
         Next
@@ -75,6 +80,7 @@ Public Class DialogWatcher
     Private ReadOnly known As New List(Of Form)
     Private ReadOnly handler As Action(Of Form)
     Private failure As Exception
+    Private ReadOnly started As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
     Private WithEvents timer As New Timer With {.Interval = 50}
 
     Public Sub New(ByVal handler As Action(Of Form))
@@ -86,6 +92,7 @@ Public Class DialogWatcher
     End Sub
 
     Private Sub timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timer.Tick
+        If failure Is Nothing And started.Elapsed.TotalSeconds > 60 Then failure = New TimeoutException("A dialog is still open after 60 seconds")
         For Each f As Form In New ArrayList(Application.OpenForms)
             If f.Visible And f.Modal And failure IsNot Nothing Then
                 f.Close()
@@ -98,8 +105,8 @@ Public Class DialogWatcher
     End Sub
 
     ''' <summary>
-    ''' After a handler fails, every modal window is closed, so the test does not wait on one,
-    ''' and Dispose throws the failure on the test's thread.
+    ''' After a handler fails, or a minute has passed, every modal window is closed, so the test
+    ''' does not wait on one, and Dispose throws the failure on the test's thread.
     ''' </summary>
     Private Sub Handle(ByVal f As Form)
         Try
