@@ -80,7 +80,7 @@ Public Class DialogWatcher
     Private ReadOnly known As New List(Of Form)
     Private ReadOnly handler As Action(Of Form)
     Private failure As Exception
-    Private ReadOnly started As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
+    Private ReadOnly started As Stopwatch = Stopwatch.StartNew()
     Private WithEvents timer As New Timer With {.Interval = 50}
 
     Public Sub New(ByVal handler As Action(Of Form))
