@@ -2,6 +2,7 @@
 ''' Job 6: computers picked from Active Directory, here the slapd stand-in of stubs/ad, which must
 ''' be running.
 ''' </summary>
+<Collection("Display")>
 Public Class ADImportTests
 
     <Fact>

@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Jobs 3 (computer list by hand), 4 (import from a text file) and 5 (export).
 ''' </summary>
+<Collection("Display")>
 Public Class ComputerListTests
 
     ''' <summary>

@@ -4,6 +4,7 @@ Imports Microsoft.Win32
 ''' Job 13 (GO) and job 14 (results). Mono cannot open a remote registry, so every computer fails
 ''' to connect; ReadKey, WriteKey and DeleteKey are run on the local Mono registry instead.
 ''' </summary>
+<Collection("Display")>
 Public Class ExecuteTests
 
     <Fact>

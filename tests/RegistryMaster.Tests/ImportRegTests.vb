@@ -4,6 +4,7 @@ Imports System.Text
 ''' <summary>
 ''' Job 12: a .reg file imported as registry actions through the Import button's second filter.
 ''' </summary>
+<Collection("Display")>
 Public Class ImportRegTests
 
     Private Function ImportThroughMain(ByVal regText As String, ByVal enc As Encoding) As RegMasterForm

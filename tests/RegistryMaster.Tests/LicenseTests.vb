@@ -4,6 +4,7 @@ Imports System.Drawing.Printing
 ''' <summary>
 ''' Job 15: Help > License shows license.txt in ShowTextDlg, which saves and prints it.
 ''' </summary>
+<Collection("Display")>
 Public Class LicenseTests
 
     <Fact>

@@ -2,6 +2,7 @@
 ''' Jobs 7 to 11: registry actions added, edited, deleted, exported and imported (.rga), with
 ''' RegKeyForm's data checks and RegKeyAction's text.
 ''' </summary>
+<Collection("Display")>
 Public Class RegActionTests
 
     Private Function Texts(ByVal main As RegMasterForm) As String()

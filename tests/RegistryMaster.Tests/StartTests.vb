@@ -4,6 +4,7 @@ Imports Microsoft.Win32
 ''' Jobs 1 (start), 2 (register) and 17 (about), and the key check under them. No key used here
 ''' verifies.
 ''' </summary>
+<Collection("Display")>
 Public Class StartTests
 
     <Fact>

@@ -6,6 +6,22 @@ Imports System.Reflection
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
+''' The tests that show windows. Starting GDI+ opens and closes an X connection; under this
+''' machine's sandbox the connection that WinForms opens right after it now and then fails
+''' (EAGAIN, "Could not open display"), so GDI+ is started first, a moment apart.
+''' </summary>
+<CollectionDefinition("Display")>
+Public Class DisplayCollection
+    Implements ICollectionFixture(Of DisplayCollection)
+
+    Public Sub New()
+        Using New Bitmap(1, 1)
+        End Using
+        Threading.Thread.Sleep(500)
+    End Sub
+End Class
+
+''' <summary>
 ''' Test helpers: an empty Mono registry for the test process, the main window as the program
 ''' opens it, file dialogs answered by name, and private handlers called by name.
 ''' </summary>
