@@ -23,7 +23,7 @@ End Class
 
 ''' <summary>
 ''' Test helpers: an empty Mono registry for the test process, the main window as the program
-''' opens it, file dialogs answered by name, and private handlers called by name.
+''' opens it, file dialogs answered with a path, and private handlers called by name.
 ''' </summary>
 Public Module UI
     Private registryPath As String
@@ -47,8 +47,9 @@ Public Module UI
     Public Function OpenMain() As RegMasterForm
         UseTempRegistry()
         Dim main As New RegMasterForm
-        Using New DialogWatcher(Sub(f) CType(f, RegistrationForm).btnCancel.PerformClick())
+        Using watcher As New DialogWatcher(Sub(f) CType(f, RegistrationForm).btnCancel.PerformClick())
             main.Show()
+            Assert.Equal(New String() {"Registration Information"}, watcher.Seen.ToArray())
         End Using
         Return main
     End Function
@@ -85,9 +86,10 @@ Public Module UI
 End Module
 
 ''' <summary>
-''' Answers each modal dialog or message box that opens while it runs: a timer on the test's thread finds
-''' the new window and hands it to the handler from the window's own message queue, so the handler
-''' may open further dialogs. The captions of the windows answered are kept in order in Seen.
+''' Answers each modal dialog or message box that opens while it runs: a timer on the test's
+''' thread finds the new window and hands it to the handler from the window's own message queue,
+''' so the handler may open further dialogs. The captions of the windows answered are kept in
+''' order in Seen.
 ''' </summary>
 Public Class DialogWatcher
     Implements IDisposable
