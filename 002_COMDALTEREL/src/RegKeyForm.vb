@@ -122,9 +122,9 @@ Partial Public Class RegKeyForm
                     Return False
                 End Try
             Case RegValType.REG_MULTI_SZ
-                ' Items are split on CR, and leftover CR/LF are stripped, so "a" & vbCrLf & "b"
-                ' gives {"a", "b"}.
-                Dim itemArr() As String = dataText.Split(New Char() {Microsoft.VisualBasic.ChrW(13)})
+                ' Items are split on LF, and leftover CR is stripped, so both "a" & vbCrLf & "b"
+                ' and "a" & vbLf & "b" (a Return typed into the box) give {"a", "b"}.
+                Dim itemArr() As String = dataText.Split(New Char() {Microsoft.VisualBasic.ChrW(10)})
                 Dim idx As Integer
                 For idx = 0 To itemArr.Length - 1
                     itemArr(idx) = itemArr(idx).Replace(vbCr, "")

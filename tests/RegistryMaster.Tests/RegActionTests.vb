@@ -56,6 +56,18 @@ Public Class RegActionTests
             Assert.Equal(New String() {"Registry Key Action", "Invalid data", "Invalid data", "Invalid data"}, watcher.Seen.ToArray())
         End Using
         Assert.Equal(New String() {"one", "two"}, keyForm.GetRegKeyAction().Data)
+        ' A Return typed into Mono's TextBox leaves a bare LF.
+        keyForm = New RegKeyForm
+        Using New DialogWatcher(Sub(f)
+                                    keyForm.actionCombo.SelectedIndex = RegActionType.WRITE
+                                    keyForm.editRegKey.Text = "Software\Test"
+                                    keyForm.valueTypeCombo.SelectedIndex = RegValType.REG_MULTI_SZ
+                                    keyForm.editData.Text = "one" & vbLf & "two"
+                                    keyForm.btnOK.PerformClick()
+                                End Sub)
+            Assert.Equal(DialogResult.OK, keyForm.ShowDialog())
+        End Using
+        Assert.Equal(New String() {"one", "two"}, keyForm.GetRegKeyAction().Data)
     End Sub
 
     ''' <summary>
