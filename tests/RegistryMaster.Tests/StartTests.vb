@@ -1,8 +1,8 @@
 Imports Microsoft.Win32
 
 ''' <summary>
-''' Jobs 1 (start), 2 (register) and 17 (about), and the key check under them. No key used here
-''' verifies.
+''' Jobs 1 (start), 2 (register), 16 (help contents) and 17 (about), and the key check under
+''' them. No key used here verifies.
 ''' </summary>
 <Collection("Display")>
 Public Class StartTests
@@ -79,6 +79,31 @@ Public Class StartTests
             main.mnuHelpAbout.PerformClick()
         End Using
         Assert.Equal(New String() {"Registry Master", "Version: 2.0.1", "UNREGISTERED"}, labels)
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub HelpContentsStartsTheViewerOnRmhelpChmBesideTheProgram()
+        Dim main As RegMasterForm = OpenMain()
+        Dim viewer As String = NewTempFile(".sh")
+        Dim report As String = NewTempFile(".txt")
+        IO.File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "printf '%s\n' ""$1"" ""$PWD"" > " & report & ".part && mv " & report & ".part " & report & vbLf)
+        Process.Start("chmod", "+x " & viewer).WaitForExit()
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
+        Using watcher As New DialogWatcher(Sub(f) DialogWatcher.Answer(f, DialogResult.OK))
+            main.mnuHelpContents.PerformClick()
+            Dim waited As Stopwatch = Stopwatch.StartNew()
+            Do Until IO.File.Exists(report) Or waited.Elapsed.TotalSeconds > 10
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            Loop
+            Assert.Empty(watcher.Seen)
+        End Using
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", Nothing)
+        Dim lines() As String = IO.File.ReadAllLines(report)
+        Assert.Equal("rmhelp.chm", lines(0))
+        Dim chm() As Byte = IO.File.ReadAllBytes(IO.Path.Combine(lines(1), lines(0)))
+        Assert.Equal("ITSF", Text.Encoding.ASCII.GetString(chm, 0, 4))
         main.Close()
     End Sub
 
