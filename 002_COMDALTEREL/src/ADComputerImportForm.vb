@@ -36,6 +36,10 @@ Partial Public Class ADComputerImportForm
         Me.Close()
     End Sub
 
+    Private Sub ADComputerImportForm_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Closed
+        If Not ADTool Is Nothing Then ADTool.Disconnect()
+    End Sub
+
     Private Sub ADComputerImportForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call PopulateTree()
     End Sub
@@ -57,6 +61,7 @@ Partial Public Class ADComputerImportForm
             MessageBoxes.ShowError("Unable to connect to Active Directory", "Error")
             ADTool.Disconnect()
             ADTool = Nothing
+            ADTree.Nodes.Clear()
         End Try
         Me.Cursor = Cursors.Default
     End Sub

@@ -84,9 +84,12 @@ Public Class ADToolBox
                     node = result.GetDirectoryEntry
                     childlist.Add(New ADTreeNode(node, node.Name))
                 Next
+                resultcollection.Dispose()
             Catch ex As Exception
                 MsgBox(ex.Message)
                 Throw ex
+            Finally
+                searcher.Dispose()
             End Try
         End If
     End Sub
@@ -113,9 +116,12 @@ Public Class ADToolBox
                     node = result.GetDirectoryEntry
                     childlist.Add(node.Properties("cn").Value)
                 Next
+                resultcollection.Dispose()
             Catch ex As Exception
                 MsgBox(ex.Message)
                 Throw ex
+            Finally
+                searcher.Dispose()
             End Try
         End If
     End Sub

@@ -98,7 +98,7 @@ Public Class RMExecuteDlg
         ' ===============================================================
         ' Make sure the first step is executed
         ' ===============================================================
-        ProgressBar.PerformStep()
+        Invoke(New MethodInvoker(AddressOf ProgressBar.PerformStep))
 
         ' ===============================================================
         ' Execute actions for each computer in the list
@@ -158,7 +158,7 @@ Public Class RMExecuteDlg
                 ' Take one overall step per skipped action so the bar still reaches its maximum
                 ' when a computer cannot be reached.
                 For Each action In actions.Items
-                    ProgressBar.PerformStep()
+                    Invoke(New MethodInvoker(AddressOf ProgressBar.PerformStep))
                 Next
 
                 bProceed = False
@@ -203,13 +203,14 @@ Public Class RMExecuteDlg
 
                     End Select
 
-                    ' This key is opened outside the Try, so a failure here is not caught by the
-                    ' handlers in this loop.
-                    Dim rootKey As RegistryKey = RegistryKey.OpenRemoteBaseKey(hive, strComp)
+                    Dim rootKey As RegistryKey = Nothing
                     Dim key As RegistryKey = Nothing
                     Dim bSkip As Boolean = False
 
                     Try
+                        ' A failure to open the remote base key for the action's hive is reported
+                        ' like a failure to open the key.
+                        rootKey = RegistryKey.OpenRemoteBaseKey(hive, strComp)
                         ' The key is opened read-only. Delete reopens it writable below, and write
                         ' goes through CreateSubKey on the root key instead.
                         key = rootKey.OpenSubKey(action.RegKey)
@@ -240,7 +241,11 @@ Public Class RMExecuteDlg
                                 AddToResults(vbNewLine)
                                 ' ReadKey writes its own report lines, so no OK is added for
                                 ' reads.
-                                ReadKey(key, action.IncludeSubkeys, action.RegVal)
+                                Try
+                                    ReadKey(key, action.IncludeSubkeys, action.RegVal)
+                                Catch ex As Exception
+                                    AddToResults("FAILED (" + ex.Message.Replace(vbNewLine, "") + ")" + vbNewLine, 2)
+                                End Try
 
                             Case RegActionType.DELETE
 
@@ -282,7 +287,7 @@ Public Class RMExecuteDlg
 
                         ' Reset the per-task bar and label after every action so the next one
                         ' starts from zero.
-                        CurrentTaskProgressBar.Value = 0
+                        Invoke(New MethodInvoker(Sub() CurrentTaskProgressBar.Value = 0))
                         SetCurrentTask("Ready")
 
                     End If
@@ -291,9 +296,9 @@ Public Class RMExecuteDlg
                     ' Close keys
                     ' ===========================================================
                     If Not key Is Nothing Then key.Close()
-                    rootKey.Close()
+                    If Not rootKey Is Nothing Then rootKey.Close()
                     ' Exactly one overall step per action, matching the progress bar maximum.
-                    ProgressBar.PerformStep()
+                    Invoke(New MethodInvoker(AddressOf ProgressBar.PerformStep))
 
                 Next
 
@@ -313,9 +318,9 @@ Public Class RMExecuteDlg
             AddToResults(vbNewLine + "Process cancelled by user" + vbNewLine)
         End If
 
-        ' The form closes from the worker after bInProgress is False, so the Closing handler does
-        ' not block it.
-        Me.Close()
+        ' The form is closed on its window's thread after bInProgress is False, so the Closing
+        ' handler does not block it.
+        Invoke(New MethodInvoker(AddressOf Me.Close))
 
     End Sub
     ' ===================================================================
@@ -380,6 +385,7 @@ Public Class RMExecuteDlg
             ' ===========================================================
             regKey.SetValue(value_name, value)
         End If
+        regKey.Close()
 
     End Sub
     ' ===================================================================
@@ -447,13 +453,14 @@ Public Class RMExecuteDlg
         ' ===========================================================
         ' Display key name and setup status
         AddToResults(key.Name + vbNewLine, tabs)
-        CurrentTaskProgressBar.Minimum = 0
-        CurrentTaskProgressBar.Value = 0
+        Invoke(New MethodInvoker(Sub() CurrentTaskProgressBar.Minimum = 0))
+        Invoke(New MethodInvoker(Sub() CurrentTaskProgressBar.Value = 0))
         ' One step is taken before reading, one per value, and one is spare. For example, 3 values
         ' give a maximum of 5, and the bar reaches 4 after the loop.
-        CurrentTaskProgressBar.Maximum = key.ValueCount + 2
-        CurrentTaskProgressBar.Step = 1
-        CurrentTaskProgressBar.PerformStep()
+        Dim nMaximum As Integer = key.ValueCount + 2
+        Invoke(New MethodInvoker(Sub() CurrentTaskProgressBar.Maximum = nMaximum))
+        Invoke(New MethodInvoker(Sub() CurrentTaskProgressBar.Step = 1))
+        Invoke(New MethodInvoker(AddressOf CurrentTaskProgressBar.PerformStep))
         SetCurrentTask("Reading " + key.Name + "...")
 
         ' ===========================================================
@@ -469,7 +476,7 @@ Public Class RMExecuteDlg
             End Try
             AddToResults(value_name + ": " + strValue + vbNewLine, tabs + 1)
 
-            CurrentTaskProgressBar.Value = CurrentTaskProgressBar.Maximum
+            Invoke(New MethodInvoker(Sub() CurrentTaskProgressBar.Value = CurrentTaskProgressBar.Maximum))
 
         Else
 
@@ -516,7 +523,7 @@ Public Class RMExecuteDlg
                 ' Cancel stops reading only after the current value has been written to the
                 ' report.
                 If bCancel Then Exit Sub
-                CurrentTaskProgressBar.PerformStep()
+                Invoke(New MethodInvoker(AddressOf CurrentTaskProgressBar.PerformStep))
 
             Next
 
@@ -534,6 +541,7 @@ Public Class RMExecuteDlg
                         ' are listed. The indent falls back to the default of 2 tabs, and full key
                         ' names show the nesting.
                         ReadKey(regKey, True)
+                        regKey.Close()
                     Catch ex As System.Security.SecurityException
                         ' OpenSubKey raises SecurityException when access is denied. Other
                         ' failures are reported generically, and reading continues with the next
@@ -557,7 +565,7 @@ Public Class RMExecuteDlg
         '
         ' Locals:   str - Custom text to show
         ' ==========================================================
-        lblCurrentTaskText.Text = str
+        Invoke(New MethodInvoker(Sub() lblCurrentTaskText.Text = str))
 
     End Sub
     ' ===================================================================
@@ -588,7 +596,7 @@ Public Class RMExecuteDlg
     ' Locals:   str - status text to show
     ' ===================================================================
     Private Sub ShowStatus(ByVal str As String)
-        lblProgress.Text = str
+        Invoke(New MethodInvoker(Sub() lblProgress.Text = str))
     End Sub
     ' ===================================================================
     ' Name: Property Results

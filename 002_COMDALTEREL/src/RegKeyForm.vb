@@ -74,11 +74,14 @@ Partial Public Class RegKeyForm
     End Sub
 
     ''' <summary>
-    ''' Empty text is returned as "" for every value type, before any type-specific parsing.
+    ''' Empty text is returned before any type-specific parsing: as an empty array for REG_BINARY
+    ''' and REG_MULTI_SZ, whose data is an array, and as "" for the other types.
     ''' </summary>
     Private Function IsDataValid(ByVal dataText As String, ByRef dataObj As Object) As Boolean
         If dataText = "" Then
             dataObj = ""
+            If valueTypeCombo.SelectedIndex = RegValType.REG_BINARY Then dataObj = New Byte() {}
+            If valueTypeCombo.SelectedIndex = RegValType.REG_MULTI_SZ Then dataObj = New String() {}
             Return True
         End If
         Select Case valueTypeCombo.SelectedIndex

@@ -395,6 +395,7 @@ Public Class RegMasterForm
       Try
          fs = File.OpenRead(filename)
          formatter = New SoapFormatter
+         formatter.SurrogateSelector = New RegActionsSelector
          actions = CType(formatter.Deserialize(fs), ArrayList)
          For Each rka In actions
             RegActionList.Items.Add(rka)
@@ -605,5 +606,20 @@ Public Class RegMasterForm
       End Try
       Return success
    End Function
+
+   ''' <summary>
+   ''' Lets an action file hold only the types that exported actions are made of. The formatter
+   ''' asks for each type before it builds an object of it, so any other type stops the import.
+   ''' </summary>
+   Private Class RegActionsSelector
+      Inherits SurrogateSelector
+
+      Public Overrides Function GetSurrogate(ByVal type As Type, ByVal context As StreamingContext, ByRef selector As ISurrogateSelector) As ISerializationSurrogate
+         If Array.IndexOf(New Type() {GetType(ArrayList), GetType(Object()), GetType(RegKeyAction), GetType(RegActionType), GetType(RegHive), GetType(RegValType), GetType(String), GetType(String()), GetType(Byte()), GetType(Integer), GetType(Boolean)}, type) < 0 Then
+            Throw New SerializationException("The file holds " & type.FullName & ", which is not part of a registry action.")
+         End If
+         Return MyBase.GetSurrogate(type, context, selector)
+      End Function
+   End Class
 
 End Class

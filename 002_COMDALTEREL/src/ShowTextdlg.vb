@@ -67,6 +67,10 @@ Public Class ShowTextDlg
       End If
     Catch ex As Exception
       MessageBoxes.ShowError("Unable to print" & ControlChars.NewLine & ex.Message, "Error printing")
+    Finally
+      ' A print that stops before its last page leaves a tail in dlgText, so the full text is
+      ' restored for later prints and saves.
+      dlgText = editText.Text
     End Try
   End Sub
 

@@ -37,6 +37,8 @@ Public Class ExecuteTests
         Dim actions As New ListBox
         actions.Items.Add(New RegKeyAction(RegActionType.READ, RegHive.HKLM, "Software"))
         Dim dlg As New RMExecuteDlg(computers, actions)
+        ' The dialog updates its controls through its window, which the program has open by then.
+        Dim handle As IntPtr = dlg.Handle
         Using New DialogWatcher(Sub(f) DialogWatcher.Answer(f, DialogResult.Yes))
             CallPrivate(dlg, "btnCancel_Click", dlg.btnCancel, EventArgs.Empty)
         End Using
@@ -48,9 +50,25 @@ Public Class ExecuteTests
     End Sub
 
     <Fact>
+    Public Sub ProgressIsShownAndTheDialogClosedOnTheWindowsThread()
+        Dim computers As New ListBox
+        computers.Items.Add("PC1")
+        Dim actions As New ListBox
+        actions.Items.Add(New RegKeyAction(RegActionType.READ, RegHive.HKLM, "Software"))
+        Dim dlg As New RMExecuteDlg(computers, actions)
+        Dim threads As New List(Of Integer)
+        AddHandler dlg.lblProgress.TextChanged, Sub() threads.Add(Threading.Thread.CurrentThread.ManagedThreadId)
+        AddHandler dlg.FormClosed, Sub() threads.Add(Threading.Thread.CurrentThread.ManagedThreadId)
+        dlg.ShowDialog()
+        Assert.Equal(Enumerable.Repeat(Threading.Thread.CurrentThread.ManagedThreadId, 2), threads)
+        Assert.Contains("Connecting to PC1...FAILED", dlg.Results)
+    End Sub
+
+    <Fact>
     Public Sub WriteReadAndDeleteWorkOnRegistryKeys()
         UseTempRegistry()
         Dim dlg As New RMExecuteDlg(New ListBox, New ListBox)
+        Dim handle As IntPtr = dlg.Handle
         Dim root As RegistryKey = Registry.LocalMachine
         CallPrivate(dlg, "WriteKey", root, "Software\RMTest\Sub", "Name", "text")
         CallPrivate(dlg, "WriteKey", root, "Software\RMTest\Sub", "", "main")

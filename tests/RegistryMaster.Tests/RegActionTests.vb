@@ -92,7 +92,21 @@ Public Class RegActionTests
         Dim main As RegMasterForm = OpenMain()
         Dim shown As String() = EditUnchanged(main, New RegKeyAction(RegActionType.WRITE, RegHive.HKU, "Software\X", "Bytes", RegValType.REG_BINARY, New Byte() {&HA, &HFF}))
         Assert.Equal(New String() {"Write", "HKEY_USERS", "Software\X", "Bytes", "REG_BINARY", "0A FF", "False"}, shown)
-        Assert.Equal(New String() {"Write HKU\Software\X\Bytes=BIN:0A FF"}, Texts(main))
+        ' Empty binary or multi-string data is an empty array, so the action is listed and opens again.
+        For Each valType As RegValType In New RegValType() {RegValType.REG_BINARY, RegValType.REG_MULTI_SZ}
+            Dim keyForm As New RegKeyForm
+            Using New DialogWatcher(Sub(f)
+                                        keyForm.actionCombo.SelectedIndex = RegActionType.WRITE
+                                        keyForm.editRegKey.Text = "Software\X"
+                                        keyForm.editValueName.Text = "Empty"
+                                        keyForm.valueTypeCombo.SelectedIndex = valType
+                                        keyForm.btnOK.PerformClick()
+                                    End Sub)
+                keyForm.ShowDialog()
+            End Using
+            Assert.Equal("", EditUnchanged(main, keyForm.GetRegKeyAction())(5))
+        Next
+        Assert.Equal(New String() {"Write HKU\Software\X\Bytes=BIN:0A FF", "Write HKLM\Software\X\Empty=BIN:", "Write HKLM\Software\X\Empty=MULTI_SZ:"}, Texts(main))
         main.Close()
     End Sub
 
@@ -143,14 +157,22 @@ Public Class RegActionTests
 
     <Fact>
     Public Sub BrokenActionFileIsReported()
-        Dim file As String = NewTempFile(".rga", "not a list of actions")
-        Dim main As RegMasterForm = OpenMain()
-        Using watcher As New DialogWatcher(Sub(f) AnswerWithFile(f, file))
-            main.RegOpenFileDialog.FilterIndex = 1
-            main.btnImportKey.PerformClick()
-            Assert.Equal("Error importing registry actions", watcher.Seen.Last())
+        Dim broken As String = NewTempFile(".rga", "not a list of actions")
+        ' A file that holds another type besides actions is refused before any object is built.
+        Dim mixed As String = NewTempFile(".rga")
+        Using fs As IO.FileStream = IO.File.Create(mixed)
+            Dim formatter As New Runtime.Serialization.Formatters.Soap.SoapFormatter
+            formatter.Serialize(fs, New ArrayList From {New RegKeyAction(RegActionType.READ, RegHive.HKLM, "K"), New Version(1, 2)})
         End Using
-        Assert.Empty(Texts(main))
+        Dim main As RegMasterForm = OpenMain()
+        For Each file As String In New String() {broken, mixed}
+            Using watcher As New DialogWatcher(Sub(f) AnswerWithFile(f, file))
+                main.RegOpenFileDialog.FilterIndex = 1
+                main.btnImportKey.PerformClick()
+                Assert.Equal("Error importing registry actions", watcher.Seen.Last())
+            End Using
+            Assert.Empty(Texts(main))
+        Next
         main.Close()
     End Sub
 
