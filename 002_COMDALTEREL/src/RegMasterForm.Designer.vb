@@ -52,7 +52,7 @@ Partial Class RegMasterForm
       Me.mnuHelpContents = New System.Windows.Forms.MenuItem
       Me.mnuHelpIndex = New System.Windows.Forms.MenuItem
       Me.MenuItem2 = New System.Windows.Forms.MenuItem
-      Me.btnHelpLicense = New System.Windows.Forms.MenuItem
+      Me.mnuHelpLicense = New System.Windows.Forms.MenuItem
       Me.mnuHelpRegister = New System.Windows.Forms.MenuItem
       Me.MenuItem1 = New System.Windows.Forms.MenuItem
       Me.mnuHelpAbout = New System.Windows.Forms.MenuItem
@@ -225,7 +225,7 @@ Partial Class RegMasterForm
       'mnuHelpMenu
       '
       Me.mnuHelpMenu.Index = 2
-      Me.mnuHelpMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuHelpContents, Me.mnuHelpIndex, Me.MenuItem2, Me.btnHelpLicense, Me.mnuHelpRegister, Me.MenuItem1, Me.mnuHelpAbout})
+      Me.mnuHelpMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuHelpContents, Me.mnuHelpIndex, Me.MenuItem2, Me.mnuHelpLicense, Me.mnuHelpRegister, Me.MenuItem1, Me.mnuHelpAbout})
       Me.mnuHelpMenu.Text = "&Help"
       '
       'mnuHelpContents
@@ -243,10 +243,10 @@ Partial Class RegMasterForm
       Me.MenuItem2.Index = 2
       Me.MenuItem2.Text = "-"
       '
-      'btnHelpLicense
+      'mnuHelpLicense
       '
-      Me.btnHelpLicense.Index = 3
-      Me.btnHelpLicense.Text = "&License"
+      Me.mnuHelpLicense.Index = 3
+      Me.mnuHelpLicense.Text = "&License"
       '
       'mnuHelpRegister
       '
@@ -651,7 +651,7 @@ Partial Class RegMasterForm
    Friend WithEvents mnuEditRegistryDelete As System.Windows.Forms.MenuItem
    Friend WithEvents mnuHelpRegister As System.Windows.Forms.MenuItem
    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
-   Friend WithEvents btnHelpLicense As System.Windows.Forms.MenuItem
+   Friend WithEvents mnuHelpLicense As System.Windows.Forms.MenuItem
    Friend WithEvents RegActionList As System.Windows.Forms.ListBox
    Friend WithEvents ToolTip As System.Windows.Forms.ToolTip
    Friend WithEvents CompOpenFileDialog As System.Windows.Forms.OpenFileDialog

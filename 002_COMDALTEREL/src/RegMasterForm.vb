@@ -420,7 +420,7 @@ Public Class RegMasterForm
       End If
    End Sub
 
-   Private Sub btnHelpLicense_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnHelpLicense.Click
+   Private Sub mnuHelpLicense_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpLicense.Click
       Dim reader As StreamReader = Nothing
       Try
          reader = New StreamReader("license.txt")

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Drawing.Printing
 
 ''' <summary>
-''' Job 15: Help > License shows license.txt in ShowTextDlg, which saves and prints it.
+''' Help > License shows license.txt in ShowTextDlg, which saves and prints it.
 ''' </summary>
 <Collection("Display")>
 Public Class LicenseTests
@@ -10,7 +10,7 @@ Public Class LicenseTests
     <Fact>
     Public Sub LicenseShowsTheShippedTextAndSavesIt()
         Dim main As RegMasterForm = OpenMain()
-        main.btnHelpLicense.PerformClick()
+        main.mnuHelpLicense.PerformClick()
         Dim dlg As ShowTextDlg = Application.OpenForms.OfType(Of ShowTextDlg)().Single()
         Assert.Equal("EULA", dlg.Text)
         Dim license As String = IO.File.ReadAllText("license.txt")
