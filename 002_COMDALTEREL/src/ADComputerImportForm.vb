@@ -71,12 +71,12 @@ Partial Public Class ADComputerImportForm
     ''' adds only direct children and stops the recursion.
     ''' </summary>
     Private Sub GetChildren(ByRef node As ADTreeNode, Optional ByVal count As Short = 1)
-        Dim newnode As Object
+        Dim newnode As ADTreeNode
         Dim children As New ArrayList
         ADTool.GetChildren(node, children)
         For Each newnode In children
-            node.Nodes.Add(CType(newnode, ADTreeNode))
-            If count > 0 Then GetChildren(CType(newnode, ADTreeNode), 0)
+            node.Nodes.Add(newnode)
+            If count > 0 Then GetChildren(newnode, 0)
         Next newnode
     End Sub
 

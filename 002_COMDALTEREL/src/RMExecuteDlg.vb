@@ -181,7 +181,6 @@ Public Class RMExecuteDlg
                     AddToResults("Performing action: " + action.ToString + "...", 1)
 
                     Dim hive As Microsoft.Win32.RegistryHive
-                    Dim rkey As Microsoft.Win32.RegistryKey
 
                     ' ===========================================================
                     ' Open root key for current action instance
@@ -205,7 +204,7 @@ Public Class RMExecuteDlg
 
                     Dim rootKey As RegistryKey = Nothing
                     Dim key As RegistryKey = Nothing
-                    Dim bSkip As Boolean = False
+                    Dim bPerform As Boolean = False
 
                     Try
                         ' A failure to open the remote base key for the action's hive is reported
@@ -216,11 +215,11 @@ Public Class RMExecuteDlg
                         key = rootKey.OpenSubKey(action.RegKey)
 
                         ' A missing key is an error for read and delete but not for write, which
-                        ' creates it. bSkip True means the action goes ahead.
+                        ' creates it.
                         If key Is Nothing And Not action.ActionType = RegActionType.WRITE Then
                             Throw New System.Exception("Key does not exist")
                         Else
-                            bSkip = True
+                            bPerform = True
                         End If
 
                     Catch ex As Exception
@@ -232,7 +231,7 @@ Public Class RMExecuteDlg
                     ' ===========================================================
                     ' Perform action
                     ' ===========================================================
-                    If bSkip Then
+                    If bPerform Then
 
                         Select Case action.ActionType
 
@@ -333,7 +332,7 @@ Public Class RMExecuteDlg
     ' Returns: Byte array converted into string as a set of hex values.
     '
     ' ===================================================================
-    Private Function ConvertBytesToString(ByVal bytArr() As Byte)
+    Private Function ConvertBytesToString(ByVal bytArr() As Byte) As String
         Dim Value As Byte
         Dim bytStr As String
         Dim strREG_BINARY As New System.Text.StringBuilder()
@@ -345,7 +344,7 @@ Public Class RMExecuteDlg
             ' ===========================================================
             ' Translate to hex and add to result
             ' ===========================================================
-            bytStr = Hex(Convert.ToInt32(Value))
+            bytStr = Hex(Value)
             ' Pad single-digit values so every byte shows as two hex digits. For example, bytes 10
             ' and 255 give "0A FF". Trim drops the trailing space, and an empty array gives "".
             If (bytStr.Length = 1) Then bytStr = "0" + bytStr

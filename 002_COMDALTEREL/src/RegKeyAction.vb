@@ -161,7 +161,7 @@ Public Class RegKeyAction
     ''' Each byte becomes two uppercase hex digits separated by spaces, e.g. 10 and 255 give "0A
     ''' FF". An empty array gives an empty string.
     ''' </summary>
-    Private Function ConvertBytesToString(ByVal bytArr As Byte()) As Object
+    Private Function ConvertBytesToString(ByVal bytArr As Byte()) As String
         Dim sBuilder As New System.Text.StringBuilder
         For Each bVal As Byte In bytArr
             Dim sHex As String = Hex(bVal)

@@ -13,10 +13,9 @@ Partial Public Class RegKeyForm
 
         'Add any initialization after the InitializeComponent() call
 
-        actionCombo.SelectedIndex = 0
-        ' Index 1 is HKEY_LOCAL_MACHINE in the hive list.
-        hiveCombo.SelectedIndex = 1
-        valueTypeCombo.SelectedIndex = 0
+        actionCombo.SelectedIndex = RegActionType.READ
+        hiveCombo.SelectedIndex = RegHive.HKLM
+        valueTypeCombo.SelectedIndex = RegValType.REG_SZ
 
     End Sub
 
@@ -144,11 +143,11 @@ Partial Public Class RegKeyForm
         Return CByte("&H" & hexVal)
     End Function
 
-    Private Function ConvertBytesToString(ByVal bytArr() As Byte) As Object
+    Private Function ConvertBytesToString(ByVal bytArr() As Byte) As String
         Dim bufStr As New StringBuilder
         Dim b As Byte
         For Each b In bytArr
-            Dim val As String = CStr(Hex(Convert.ToInt32(b)))
+            Dim val As String = Hex(b)
             ' Hex gives no leading zero, so 10 becomes "A" and needs padding to "0A".
             If val.Length = 1 Then val = "0" & val
             bufStr.Append(val & " ")
@@ -180,14 +179,14 @@ Partial Public Class RegKeyForm
         CheckOKEnabled()
     End Sub
     ''' <summary>
-    ''' With no value name the action targets the whole key, so the type resets to index 0 and
+    ''' With no value name the action targets the whole key, so the type resets to REG_SZ and
     ''' subkeys become selectable. A value name rules subkeys out.
     ''' </summary>
     Private Sub CheckValueTypeEnabled()
         If editValueName.Text.Trim.Length = 0 Then
 
             ' Reset value type combo, disable it
-            valueTypeCombo.SelectedIndex = 0
+            valueTypeCombo.SelectedIndex = RegValType.REG_SZ
             valueTypeCombo.Enabled = False
 
             ' Enable include subkeys checkbox
