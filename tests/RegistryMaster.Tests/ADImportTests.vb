@@ -1,6 +1,6 @@
 ''' <summary>
-''' Job 6: computers picked from Active Directory, here the slapd stand-in of stubs/ad, which must
-''' be running.
+''' Computers picked from Active Directory, here the slapd stand-in of stubs/ad, which must be
+''' running.
 ''' </summary>
 <Collection("Display")>
 Public Class ADImportTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 3 (computer list by hand), 4 (import from a text file) and 5 (export).
+''' The computer list: names typed by hand, imported from a text file and exported.
 ''' </summary>
 <Collection("Display")>
 Public Class ComputerListTests

@@ -1,7 +1,7 @@
 Imports Microsoft.Win32
 
 ''' <summary>
-''' Job 13 (GO) and job 14 (results). Mono cannot open a remote registry, so every computer fails
+''' GO and its results. Mono cannot open a remote registry, so every computer fails
 ''' to connect; ReadKey, WriteKey and DeleteKey are run on the local Mono registry instead.
 ''' </summary>
 <Collection("Display")>

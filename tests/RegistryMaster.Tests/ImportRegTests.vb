@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Text
 
 ''' <summary>
-''' Job 12: a .reg file imported as registry actions through the Import button's second filter.
+''' A .reg file imported as registry actions through the Import button's second filter.
 ''' </summary>
 <Collection("Display")>
 Public Class ImportRegTests

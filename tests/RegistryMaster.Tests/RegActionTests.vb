@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 7 to 11: registry actions added, edited, deleted, exported and imported (.rga), with
+''' Registry actions added, edited, deleted, exported and imported (.rga), with
 ''' RegKeyForm's data checks and RegKeyAction's text.
 ''' </summary>
 <Collection("Display")>

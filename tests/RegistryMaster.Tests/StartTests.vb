@@ -1,8 +1,8 @@
 Imports Microsoft.Win32
 
 ''' <summary>
-''' Jobs 1 (start), 2 (register), 16 (help contents) and 17 (about), and the key check under
-''' them. No key used here verifies.
+''' Start, registration, Help > Contents and About, and the key check under them. No key used
+''' here verifies.
 ''' </summary>
 <Collection("Display")>
 Public Class StartTests
